@@ -464,6 +464,60 @@ Public Class CreateStampForm
     End Function
 
     ''' <summary>
+    ''' Composes the seal that stinfo describes, 15 mm across, as an image, and places it on the
+    ''' current sheet as a sketch picture centred at (x, y) millimetres.
+    ''' </summary>
+    Private Sub subSealComposition2(swModel As ModelDoc2, swDrawDoc As DrawingDoc, x As Double, y As Double, stinfo As StampPrintInfo)
+        Const SEAL_MM As Double = 15        '印影の直径(mm)
+        Const PX_PER_MM As Integer = 20     '画像の解像度(px/mm)
+        Dim size As Integer = SEAL_MM * PX_PER_MM
+        Dim penWidth As Single = GetLineThin(iSldWorks)(stinfo.Line) * PX_PER_MM
+        Dim col As Color = If(stinfo.isMonoChrome, Color.Black, Color.Red)
+        Dim c As Single = size / 2          '中心
+        Dim r As Single = c - penWidth / 2 - 1
+        Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "CreateStamp.png")
+
+        Using bmp As New Bitmap(size, size), g As Graphics = Graphics.FromImage(bmp), pen As New Pen(col, penWidth), br As New SolidBrush(col)
+            g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
+            g.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
+            g.DrawEllipse(pen, c - r, c - r, 2 * r, 2 * r)
+            Select Case stinfo.stampType
+                Case 0  '三行横: 上文字、日付、下文字を二本の横線で区切る
+                    Dim d As Single = r * 0.3           '中心から横線まで
+                    Dim w As Single = Math.Sqrt(r * r - d * d)
+                    g.DrawLine(pen, c - w, c - d, c + w, c - d)
+                    g.DrawLine(pen, c - w, c + d, c + w, c + d)
+                    DrawFitText(g, stinfo.strText1_1, stinfo.strFont, br, New RectangleF(c - r * 0.6, c - r * 0.85, r * 1.2, r * 0.85 - d - penWidth))
+                    DrawFitText(g, stinfo.strText1_2, stinfo.strFont, br, New RectangleF(c - w + penWidth, c - d + penWidth, 2 * (w - penWidth), 2 * (d - penWidth)))
+                    DrawFitText(g, stinfo.strText1_3, stinfo.strFont, br, New RectangleF(c - r * 0.6, c + d + penWidth, r * 1.2, r * 0.85 - d - penWidth))
+                Case 1  '一行縦: 一文字ずつ上から下へ
+                    DrawFitText(g, String.Join(vbLf, stinfo.strText2.ToCharArray()), stinfo.strFont, br, New RectangleF(c - r * 0.4, c - r * 0.8, r * 0.8, r * 1.6))
+                Case 2  '一行横
+                    DrawFitText(g, stinfo.strText3, stinfo.strFont, br, New RectangleF(c - r * 0.8, c - r * 0.4, r * 1.6, r * 0.8))
+            End Select
+            bmp.Save(strFile, Imaging.ImageFormat.Png)
+        End Using
+
+        'スケッチ画像として挿入し、左下を原点に配置(m)
+        Dim swPicture As SketchPicture = swModel.SketchManager.InsertSketchPicture(strFile)
+        swPicture.SetOrigin((x - SEAL_MM / 2) / 1000, (y - SEAL_MM / 2) / 1000)
+        swPicture.SetSize(SEAL_MM / 1000, SEAL_MM / 1000, True)
+        IO.File.Delete(strFile)
+    End Sub
+
+    ''' <summary>Draws the text centred in rc, at the largest size that fits it.</summary>
+    Private Sub DrawFitText(g As Graphics, strText As String, strFont As String, br As Brush, rc As RectangleF)
+        Dim sf As New StringFormat With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center}
+        Dim sz As SizeF
+        Using fnt As New Font(strFont, 100, GraphicsUnit.Pixel)
+            sz = g.MeasureString(strText, fnt)
+        End Using
+        Using fnt As New Font(strFont, 100 * Math.Min(rc.Width / sz.Width, rc.Height / sz.Height), GraphicsUnit.Pixel)
+            g.DrawString(strText, fnt, br, rc, sf)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Sets a paper-size preference from the current sheet. Returns False when the sheet is not a
     ''' standard A size, not a listed user size, and not one of the two accepted printer paper
     ''' codes.

@@ -253,7 +253,7 @@ Public Class iniSettings
     ''' Appends a non-blank text to the array unless it is already there. Blank or whitespace-only
     ''' text leaves the array unchanged.
     ''' </summary>
-    Private Sub AddArrayText(ByRef arrValue As String(), ByVal cboxText As String)
+    Friend Sub AddArrayText(ByRef arrValue As String(), ByVal cboxText As String)
         Dim i As Integer
         Dim sFlag As Boolean
 

@@ -491,7 +491,7 @@ Public Class CreateStampForm
                     DrawFitText(g, stinfo.strText1_2, stinfo.strFont, br, New RectangleF(c - w + penWidth, c - d + penWidth, 2 * (w - penWidth), 2 * (d - penWidth)))
                     DrawFitText(g, stinfo.strText1_3, stinfo.strFont, br, New RectangleF(c - r * 0.6, c + d + penWidth, r * 1.2, r * 0.85 - d - penWidth))
                 Case 1  '一行縦: 一文字ずつ上から下へ
-                    DrawFitText(g, String.Join(vbLf, stinfo.strText2.ToCharArray()), stinfo.strFont, br, New RectangleF(c - r * 0.4, c - r * 0.8, r * 0.8, r * 1.6))
+                    DrawFitText(g, String.Join(Of Char)(vbLf, stinfo.strText2), stinfo.strFont, br, New RectangleF(c - r * 0.4, c - r * 0.8, r * 0.8, r * 1.6))
                 Case 2  '一行横
                     DrawFitText(g, stinfo.strText3, stinfo.strFont, br, New RectangleF(c - r * 0.8, c - r * 0.4, r * 1.6, r * 0.8))
             End Select
@@ -513,7 +513,7 @@ Public Class CreateStampForm
             sz = g.MeasureString(strText, fnt)
         End Using
         Using fnt As New Font(strFont, 100 * Math.Min(rc.Width / sz.Width, rc.Height / sz.Height), GraphicsUnit.Pixel)
-            g.DrawString(strText, fnt, br, rc, sf)
+            g.DrawString(strText, fnt, br, New PointF(rc.X + rc.Width / 2, rc.Y + rc.Height / 2), sf)
         End Using
     End Sub
 

@@ -71,10 +71,12 @@ Public Class AddinTests
 
     <Fact>
     Sub TheMenuCommandsRefuseWithoutALicence()
+        ' Called by the callback names that ConnectToSW gives the menus, as SolidWorks calls them.
         Dim addin As SwAddin = Connect().Addin
-        Assert.Contains("ライセンスの取得ができないため実行できません。", Assert.Single(Messages(AddressOf addin.PririmexTStamp)))
-        Assert.Contains("残期間", Assert.Single(Messages(AddressOf addin.PririmexLkcheck)))
-        Assert.Contains("返却", Assert.Single(Messages(AddressOf addin.PririmexLHenkyaku)))
+        Dim run As Func(Of String, String) = Function(callback) Assert.Single(Messages(Sub() CallByName(addin, callback, CallType.Method)))
+        Assert.Contains("ライセンスの取得ができないため実行できません。", run("PririmexTStamp"))
+        Assert.Contains("残期間", run("PririmexLkcheck"))
+        Assert.Contains("返却", run("PririmexLHenkyaku"))
         Assert.Empty(Application.OpenForms.OfType(Of CreateStampForm))
     End Sub
 End Class

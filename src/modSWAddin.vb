@@ -230,7 +230,8 @@ Public Class iniSettings
 
             ' The history list is rewritten only when add is True. The remaining values below are
             ' saved every time.
-            fncWriteValueString("CreateStampFormSetting", "CreateStampFormList", Join(arrText, ","), INIFILE)
+            G_INI_CREATESTAMP_LIST = Join(arrText, ",")
+            fncWriteValueString("CreateStampFormSetting", "CreateStampFormList", G_INI_CREATESTAMP_LIST, INIFILE)
         End If
         fncWriteValueString("CreateStampFormSetting", "ComboText1", stpinfo.strText1_1, INIFILE)
         fncWriteValueString("CreateStampFormSetting", "ComboText2", stpinfo.strText1_3, INIFILE)

@@ -135,9 +135,13 @@ Public Class StampFormTests
         Using f As CreateStampForm = OpenStampForm(c.App, c.Addin)
             Ctl(Of ComboBox)(f, "ComboBox1").Text = "検図"
             Assert.Empty(Stamp(f, 0, "山田"))
+            Assert.Equal("検図,山田", Saved("CreateStampFormList"))
+            ' A second stamp in the same form keeps the first one's texts.
+            Ctl(Of ComboBox)(f, "ComboBox1").Text = "承認"
+            Assert.Empty(Stamp(f, 0, "山田"))
         End Using
 
-        Dim pic As SketchPicture = Assert.Single(c.App.ActiveDoc.Pictures)
+        Dim pic As SketchPicture = c.App.ActiveDoc.Pictures(0)
         Assert.Equal(0.015, pic.Width, 9)
         Assert.Equal(0.015, pic.Height, 9)
         Assert.Equal(0.1, pic.OriginX + pic.Width / 2, 9)
@@ -151,7 +155,7 @@ Public Class StampFormTests
             Assert.Contains(Enumerable.Range(band.Top, band.Height), Function(y) Enumerable.Range(band.Left, band.Width).Any(Function(x) Coloured(img.GetPixel(x, y), Color.Red)))
         Next
 
-        Assert.Equal("検図,山田", Saved("CreateStampFormList"))
+        Assert.Equal("検図,山田,承認", Saved("CreateStampFormList"))
         Assert.Equal("100", Saved("X"))
         Assert.Equal("50", Saved("Y"))
     End Sub

@@ -141,6 +141,7 @@ Public Class StampFormTests
             Assert.Empty(Stamp(f, 0, "山田"))
         End Using
 
+        Assert.Equal(2, c.App.ActiveDoc.Pictures.Count)
         Dim pic As SketchPicture = c.App.ActiveDoc.Pictures(0)
         Assert.Equal(0.015, pic.Width, 9)
         Assert.Equal(0.015, pic.Height, 9)

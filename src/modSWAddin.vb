@@ -420,6 +420,7 @@ Public Class SwAddin
                 ' a repeated load attempt does not show the message twice. Example: stored
                 ' 10:00:00, now 10:00:12 gives 12 s, so it returns False with no message.
                 If ts.TotalSeconds >= 0.5 And ts.TotalSeconds <= 30 Then
+                    regkey.Close()
                     Return False
                 End If
             End If
@@ -435,8 +436,10 @@ Public Class SwAddin
                 ' Store the refusal time that the window check above reads on the next load.
                 regkey.SetValue("99", Format(My.Computer.Clock.LocalTime, "yyyy'/'MM'/'dd HH':'mm':'ss"))
             Else
-                Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\CKIT\BTKIT0010100SWCK2010").SetValue("99", Format(My.Computer.Clock.LocalTime, "yyyy'/'MM'/'dd HH':'mm':'ss"))
+                regkey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\CKIT\BTKIT0010100SWCK2010")
+                regkey.SetValue("99", Format(My.Computer.Clock.LocalTime, "yyyy'/'MM'/'dd HH':'mm':'ss"))
             End If
+            regkey.Close()
 
             Return False
         End If

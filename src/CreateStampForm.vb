@@ -566,23 +566,22 @@ Public Class CreateStampForm
                     strName = Strings.Right(G_INI_PUSERSIZE(j), Len(G_INI_PUSERSIZE(j)) - i)
 
                     If strName = "A0" Then
-                        ' These codes are matched against the swDwgPaperSizes_e cases below.
-                        nType = 11
+                        nType = swDwgPaperSizes_e.swDwgPaperA0size
                         Exit For
                     ElseIf strName = "A1" Then
-                        nType = 10
+                        nType = swDwgPaperSizes_e.swDwgPaperA1size
                         Exit For
                     ElseIf strName = "A2" Then
-                        nType = 9
+                        nType = swDwgPaperSizes_e.swDwgPaperA2size
                         Exit For
                     ElseIf strName = "A3" Then
-                        nType = 8
+                        nType = swDwgPaperSizes_e.swDwgPaperA3size
                         Exit For
                     ElseIf strName = "A4" Then
-                        nType = 6
+                        nType = swDwgPaperSizes_e.swDwgPaperA4size
                         Exit For
                     ElseIf strName = "A4P" Then
-                        nType = 7
+                        nType = swDwgPaperSizes_e.swDwgPaperA4sizeVertical
                         Exit For
                     End If
                     ' The first entry whose size matches ends the search. An unrecognised name
@@ -683,7 +682,7 @@ Public Class CreateStampForm
         'バックスペース以外の文字キーが押された場合入力可能かどうかチェック
         If e.KeyChar < "0"c OrElse "9"c < e.KeyChar Then
 
-            If e.KeyChar <> Chr(8) Then
+            If e.KeyChar <> ControlChars.Back Then
                 'バックスペース以外は
                 If strKeyPressChar <> "." Then
                     If strKeyPressChar <> "-" Then

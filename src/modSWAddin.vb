@@ -447,7 +447,7 @@ Public Class SwAddin
         b = LicCheck(True)
         If b = False Then Return False
         ' This entry is shown for drawing documents, matching the RemoveMenu call on disconnect.
-        iSwApp.AddMenuItem3(3, addinID, "図面捺印ツール@コレクションキットR", 0, "PririmexTStamp", "", TOOLNAME, "")
+        iSwApp.AddMenuItem3(swDocumentTypes_e.swDocDRAWING, addinID, "図面捺印ツール@コレクションキットR", 0, "PririmexTStamp", "", TOOLNAME, "")
         g_AddinMenuSW = 1
         ' Another tool may already have created this shared menu with its licence entries. If
         ' "ライセンス返却" is found, the shared entries are not added again.

@@ -77,7 +77,7 @@ Public Class CreateStampForm
         G_INI_CREATESTAMP_FONTTEXT = fncSysIniRead("CreateStampFormSetting", "FontText", sIniFile)
         G_INI_CREATESTAMP_LINE = fncSysIniRead("CreateStampFormSetting", "SelectLine", sIniFile)
         G_INI_CREATESTAMP_TAB = fncSysIniRead("CreateStampFormSetting", "SelectTab", sIniFile)
-        G_INI_CREATESTAMP_MONOCHORME = fncSysIniRead("CreateStampFormSetting", "MONOCHROME", sIniFile)
+        G_INI_CREATESTAMP_MONOCHROME = fncSysIniRead("CreateStampFormSetting", "MONOCHROME", sIniFile)
         G_INI_CREATESTAMP_X = fncSysIniRead("CreateStampFormSetting", "X", sIniFile)
         G_INI_CREATESTAMP_Y = fncSysIniRead("CreateStampFormSetting", "Y", sIniFile)
         G_INI_CREATESTAMP_ONSCREEN = fncSysIniRead("CreateStampFormSetting", "ONSCREEN", sIniFile)
@@ -160,10 +160,10 @@ Public Class CreateStampForm
             Me.ComboBox6.SelectedIndex = 1
         End If
 
-        If Not G_INI_CREATESTAMP_MONOCHORME = "ERR" Then
+        If Not G_INI_CREATESTAMP_MONOCHROME = "ERR" Then
             ' Convert.ToBoolean accepts only "True" or "False" in any letter case; other text
             ' throws.
-            Me.CheckBox1.Checked = Convert.ToBoolean(G_INI_CREATESTAMP_MONOCHORME)
+            Me.CheckBox1.Checked = Convert.ToBoolean(G_INI_CREATESTAMP_MONOCHROME)
         Else
             Me.CheckBox1.Checked = False
         End If
@@ -435,14 +435,14 @@ Public Class CreateStampForm
 
         vExportData = iSldWorks.GetExportFileData(swExportDataFileType_e.swExportPdfData)
 
-        Dim sngModeFilthreShold As Double = 0
+        Dim dblModeFilterThreshold As Double = 0
 
         If G_SWVER > 22 Then
             If stinfo.stampType = 1 Then '縦印のみモノクロ化しない
                 ' The current threshold is read before it is lowered so the user's value can be
                 ' put back once the stamp is composed. The override applies only to the one-line
                 ' vertical layout on versions above 22.
-                sngModeFilthreShold = swDrawDoc.Extension.GetUserPreferenceDouble(swUserPreferenceDoubleValue_e.swRasterImageModeFilterThreshold, 0)
+                dblModeFilterThreshold = swDrawDoc.Extension.GetUserPreferenceDouble(swUserPreferenceDoubleValue_e.swRasterImageModeFilterThreshold, 0)
                 swDrawDoc.Extension.SetUserPreferenceDouble(swUserPreferenceDoubleValue_e.swRasterImageModeFilterThreshold, 0, 0.00001)
             End If
         End If
@@ -453,7 +453,7 @@ Public Class CreateStampForm
             If stinfo.stampType = 1 Then '縦印のみモノクロ化しない
                 ' Restores the value saved before composition, under the same version and layout
                 ' test, so other layouts never touch this setting.
-                swDrawDoc.Extension.SetUserPreferenceDouble(swUserPreferenceDoubleValue_e.swRasterImageModeFilterThreshold, 0, sngModeFilthreShold)
+                swDrawDoc.Extension.SetUserPreferenceDouble(swUserPreferenceDoubleValue_e.swRasterImageModeFilterThreshold, 0, dblModeFilterThreshold)
             End If
         End If
 

@@ -14,7 +14,7 @@ Public Module modGlobal
     Public G_INI_CREATESTAMP_FONTTEXT As String
     Public G_INI_CREATESTAMP_LINE As String
     Public G_INI_CREATESTAMP_TAB As String
-    Public G_INI_CREATESTAMP_MONOCHORME As String
+    Public G_INI_CREATESTAMP_MONOCHROME As String
     Public G_INI_CREATESTAMP_X As String
     Public G_INI_CREATESTAMP_Y As String
     Public G_INI_CREATESTAMP_ONSCREEN As String

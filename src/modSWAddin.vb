@@ -500,7 +500,7 @@ Public Class SwAddin
             MsgBox("ライセンスの取得ができないため実行できません。", vbExclamation, "ＣＡＤ便利ツール")
             Exit Sub
         End If
-        Dim swModel As SldWorks = Me.SwApp
+        Dim swApp As SldWorks = Me.SwApp
         Dim modelDoc As ModelDoc2
         Dim drawingDoc As DrawingDoc
         Dim strSheetName As String
@@ -508,7 +508,7 @@ Public Class SwAddin
 
         ' The stamp entry sits on the drawing menu, so the active document is expected to be a
         ' drawing here.
-        modelDoc = swModel.ActiveDoc
+        modelDoc = swApp.ActiveDoc
         Call modelDoc.ClearSelection2(True)
         drawingDoc = modelDoc
         sheet = drawingDoc.GetCurrentSheet
@@ -518,7 +518,7 @@ Public Class SwAddin
         Call Application.DoEvents()
 
 
-        Dim frm As New CreateStampForm(swModel, Me)
+        Dim frm As New CreateStampForm(swApp, Me)
         frm.StartPosition = FormStartPosition.CenterScreen          '画面中央表示
         ' Keeps the dialog above the SolidWorks window.
         frm.TopMost = True

@@ -190,7 +190,7 @@ Public Class CreateStampForm
 
         If Not G_INI_CREATESTAMP_TAB = "ERR" Then
             ' The saved tab must be 0 to 2 to match the stamp types.
-            Me.TabControl1.SelectedIndex = CInt(Convert.ToInt16(G_INI_CREATESTAMP_TAB))
+            Me.TabControl1.SelectedIndex = Convert.ToInt16(G_INI_CREATESTAMP_TAB)
         Else
             ' Select does not change SelectedIndex. The first tab shows because the designer sets
             ' SelectedIndex to 0.
@@ -240,8 +240,8 @@ Public Class CreateStampForm
         'アクティブドキュメントが閲覧モードの場合、編集モードで開く
         Dim swModel As ModelDoc2
         Dim strFName As String
-        Dim model_err As Integer = Nothing
-        Dim warns As Integer = Nothing
+        Dim model_err As Integer
+        Dim warns As Integer
 
         swModel = iSldWorks.ActiveDoc
 

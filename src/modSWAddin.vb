@@ -470,7 +470,6 @@ Public Class SwAddin
             iSwApp.AddMenuItem3(swDocumentTypes_e.swDocNONE, addinID, "ライセンス返却@コレクションキットR", -1, "PririmexLHenkyaku", "", "コレクションキットR", "")
             iSwApp.AddMenuItem3(swDocumentTypes_e.swDocNONE, addinID, "残期間表示@コレクションキットR", -1, "PririmexLkcheck", "", "コレクションキットR", "")
         End If
-        ConnectToSW = True
         Return True
 
     End Function

@@ -432,13 +432,11 @@ Public Class SwAddin
                 strMsg = strMsg & "未対応バージョンのため、組込を中止します。"
             End If
             MsgBox(strMsg, vbExclamation, "ＣＡＤ便利ツール")
-            If regkey IsNot Nothing Then
-                ' Store the refusal time that the window check above reads on the next load.
-                regkey.SetValue("99", Format(My.Computer.Clock.LocalTime, "yyyy'/'MM'/'dd HH':'mm':'ss"))
-            Else
+            If regkey Is Nothing Then
                 regkey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\CKIT\BTKIT0010100SWCK2010")
-                regkey.SetValue("99", Format(My.Computer.Clock.LocalTime, "yyyy'/'MM'/'dd HH':'mm':'ss"))
             End If
+            ' Store the refusal time that the window check above reads on the next load.
+            regkey.SetValue("99", Format(My.Computer.Clock.LocalTime, "yyyy'/'MM'/'dd HH':'mm':'ss"))
             regkey.Close()
 
             Return False
